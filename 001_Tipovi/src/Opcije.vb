@@ -1006,6 +1006,12 @@ Public Class Opcije
                             Catch ex As Exception
                                 _AutoIspisIznosiRacun = 0
                             End Try
+                        Case "InozemniIspisProracun"
+                            Try
+                                _InozemniIspisProracun = xAttr.InnerText
+                            Catch ex As Exception
+                                _InozemniIspisProracun = 0
+                            End Try
                         Case "Boja2"
                             Try
                                 ' Colours are stored as "A;R;G;B", e.g. Color.Yellow as

@@ -32,7 +32,6 @@ Partial Class Form1
         '
         'btnProvijeri
         '
-        Me.btnProvijeri.Enabled = False
         Me.btnProvijeri.Location = New System.Drawing.Point(146, 13)
         Me.btnProvijeri.Name = "btnProvijeri"
         Me.btnProvijeri.Size = New System.Drawing.Size(172, 28)
@@ -93,7 +92,6 @@ Partial Class Form1
         'LinkLabel1
         '
         Me.LinkLabel1.AutoSize = True
-        Me.LinkLabel1.Enabled = False
         Me.LinkLabel1.Location = New System.Drawing.Point(238, 82)
         Me.LinkLabel1.Name = "LinkLabel1"
         Me.LinkLabel1.Size = New System.Drawing.Size(80, 14)
