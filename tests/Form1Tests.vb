@@ -17,6 +17,7 @@ Public Class Form1Tests
     Private ReadOnly poruke As New List(Of String)
     Private ReadOnly zatvarac As New Timer With {.Interval = 100}
     Private server As Process
+    Private forma As Form1
 
     Public Sub New()
         PripremiRegistar()
@@ -67,52 +68,41 @@ Public Class Form1Tests
         Loop
     End Sub
 
-    Private Function Pokazi() As Form1
-        Dim forma As New Form1()
+    Private Sub Pokazi()
+        forma = New Form1()
         forma.Show()
-        Return forma
-    End Function
+    End Sub
 
-    Private Shared Function Gumb(forma As Form1, ime As String) As Button
+    Private Function Gumb(ime As String) As Button
         Return CType(forma.Controls(ime), Button)
     End Function
 
-    <Fact>
-    Public Sub ProvjeraNalaziNovijuVerziju()
-        PokreniServer("1.0.1.0")
-        Dim forma = Pokazi()
-        Gumb(forma, "btnInstaliraj").Enabled = False
-        Gumb(forma, "btnProvijeri").PerformClick()
-        Assert.Equal({"Nadogradnja za aplikaciju je pronađena na poslužitelju"}, poruke)
-        Assert.True(Gumb(forma, "btnInstaliraj").Enabled)
-        forma.Close()
-    End Sub
-
-    <Fact>
-    Public Sub ProvjeraBezNovijeVerzije()
-        PokreniServer("1.0.0.0")
-        Dim forma = Pokazi()
-        Gumb(forma, "btnProvijeri").PerformClick()
-        Assert.Equal({"Nadogradnja za aplikaciju nije pronađena na poslužitelju"}, poruke)
-        Assert.False(Gumb(forma, "btnInstaliraj").Enabled)
-        forma.Close()
+    <Theory>
+    <InlineData("1.0.1.0", "Nadogradnja za aplikaciju je pronađena na poslužitelju", True)>
+    <InlineData("1.0.0.0", "Nadogradnja za aplikaciju nije pronađena na poslužitelju", False)>
+    Public Sub ProvjeraUsporedujeVerzije(verzija As String, poruka As String, instalirajOmogucen As Boolean)
+        PokreniServer(verzija)
+        Pokazi()
+        Gumb("btnInstaliraj").Enabled = Not instalirajOmogucen
+        Gumb("btnProvijeri").PerformClick()
+        Assert.Equal({poruka}, poruke)
+        Assert.Equal(instalirajOmogucen, Gumb("btnInstaliraj").Enabled)
     End Sub
 
     <Fact>
     Public Sub NedostupanPosluziteljJavljaIznimku()
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
         Dim ocekivano = Assert.Throws(Of WebException)(Sub() Call New WebClient().OpenRead(Url & "Verzija.txt")).Message
-        Dim forma = Pokazi()
-        Gumb(forma, "btnProvijeri").PerformClick()
+        Pokazi()
+        Gumb("btnProvijeri").PerformClick()
         Assert.Equal({ocekivano}, poruke)
-        forma.Close()
     End Sub
 
     <Fact>
     Public Sub InstalacijaPokreceInstalerIZatvaraFormu()
         PokreniServer("1.0.1.0")
-        Dim forma = Pokazi()
-        Gumb(forma, "btnInstaliraj").PerformClick()
+        Pokazi()
+        Gumb("btnInstaliraj").PerformClick()
         Cekaj(Function() forma.IsDisposed)
         Assert.Equal({"Nadogradnja je uspješno završena."}, poruke)
         Assert.True(IO.File.Exists(mapa & "/PutniUpdate.exe"))
@@ -123,23 +113,23 @@ Public Class Form1Tests
     <Fact>
     Public Sub NeuspjeliDownloadJavljaGresku()
         PokreniServer("1.0.1.0", saInstalaterom:=False)
-        Dim forma = Pokazi()
-        Gumb(forma, "btnInstaliraj").PerformClick()
+        Pokazi()
+        Gumb("btnInstaliraj").PerformClick()
         Cekaj(Function() poruke.Count > 0)
         Assert.StartsWith("Download nije završen: ", poruke.Single())
         Assert.False(forma.IsDisposed)
-        forma.Close()
     End Sub
 
     <Fact>
     Public Sub OdustaniZatvaraFormu()
-        Dim forma = Pokazi()
-        Gumb(forma, "btnClose").PerformClick()
+        Pokazi()
+        Gumb("btnClose").PerformClick()
         Assert.True(forma.IsDisposed)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         zatvarac.Dispose()
+        If forma IsNot Nothing Then forma.Dispose()
         If server IsNot Nothing Then server.Kill()
     End Sub
 End Class
