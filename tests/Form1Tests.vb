@@ -28,6 +28,7 @@ Public Class Form1Tests
         End Using
         IO.Directory.CreateDirectory(posluzitelj)
         IO.File.Copy(instalater, mapa & "/Putni nalog .NET.exe")
+        Argumenti()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         AddHandler zatvarac.Tick, Sub()
                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
@@ -68,6 +69,12 @@ Public Class Form1Tests
         Loop
     End Sub
 
+    ''' <summary>Sets My.Application.CommandLineArgs of the updater, as its command line would.</summary>
+    Private Shared Sub Argumenti(ParamArray argumenti As String())
+        Dim aplikacija = GetType(Form1).Assembly.GetType("Updater.My.MyProject").GetProperty("Application", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(aplikacija, Array.AsReadOnly(argumenti))
+    End Sub
+
     Private Sub Pokazi()
         forma = New Form1()
         forma.Show()
@@ -78,15 +85,32 @@ Public Class Form1Tests
     End Function
 
     <Theory>
-    <InlineData("1.0.1.0", "Nadogradnja za aplikaciju je pronađena na poslužitelju", True)>
-    <InlineData("1.0.0.0", "Nadogradnja za aplikaciju nije pronađena na poslužitelju", False)>
-    Public Sub ProvjeraUsporedujeVerzije(verzija As String, poruka As String, instalirajOmogucen As Boolean)
+    <InlineData("1.0.0.0", "1.0.1.0", "Nadogradnja za aplikaciju je pronađena na poslužitelju", True)>
+    <InlineData("1.0.0.0", "1.0.0.0", "Nadogradnja za aplikaciju nije pronađena na poslužitelju", False)>
+    <InlineData("1.0.0.15", "1.0.1.0", "Nadogradnja za aplikaciju je pronađena na poslužitelju", True)>
+    <InlineData(Nothing, "1.0.1.0", "Nadogradnja za aplikaciju je pronađena na poslužitelju", True)>
+    Public Sub ProvjeraUsporedujeVerzije(instalirana As String, verzija As String, poruka As String, instalirajOmogucen As Boolean)
+        If instalirana Is Nothing Then
+            Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Drabera\PutniNalogNET")
+        Else
+            Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Drabera\PutniNalogNET\Version", "Version", instalirana)
+        End If
         PokreniServer(verzija)
         Pokazi()
         Gumb("btnInstaliraj").Enabled = Not instalirajOmogucen
         Gumb("btnProvijeri").PerformClick()
         Assert.Equal({poruka}, poruke)
         Assert.Equal(instalirajOmogucen, Gumb("btnInstaliraj").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AutomatskaProvjeraBezNoveVerzijeNeInstalira()
+        PokreniServer("1.0.0.0")
+        Argumenti("1")
+        Pokazi()
+        Cekaj(Function() poruke.Count > 0)
+        Assert.Equal({"Nadogradnja za aplikaciju nije pronađena na poslužitelju"}, poruke)
+        Assert.False(IO.File.Exists(mapa & "/PutniUpdate.exe"))
     End Sub
 
     <Fact>

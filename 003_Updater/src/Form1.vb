@@ -21,6 +21,11 @@ Public Class Form1
                 Application.DoEvents()
             End While
             progres.Value += 1
+            If myProcess.ExitCode <> 0 Then
+                MessageBox.Show("Nadogradnja nije uspjela: " & myProcess.ExitCode, "Nadogradnja", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                lbOpis.Text = String.Empty
+                Exit Sub
+            End If
 
             MessageBox.Show("Nadogradnja je uspješno završena.", "Nadogradnja", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -63,10 +68,10 @@ Public Class Form1
 
             strVerzijaNova = strLine.Split(".".ToCharArray)
 
-            Dim iVerzNova As Integer = CInt(strVerzijaNova(0)) * 1000 + CInt(strVerzijaNova(1)) * 100 + CInt(strVerzijaNova(2)) * 10 + CInt(strVerzijaNova(3))
+            Dim iVerzNova As New Version(CInt(strVerzijaNova(0)), CInt(strVerzijaNova(1)), CInt(strVerzijaNova(2)), CInt(strVerzijaNova(3)))
 
             strVerzijaNova = strVerzijaStara.Split(".".ToCharArray)
-            Dim iVerzihaStara As Integer = CInt(strVerzijaNova(0)) * 1000 + CInt(strVerzijaNova(1)) * 100 + CInt(strVerzijaNova(2)) * 10 + CInt(strVerzijaNova(3))
+            Dim iVerzihaStara As New Version(CInt(strVerzijaNova(0)), CInt(strVerzijaNova(1)), CInt(strVerzijaNova(2)), CInt(strVerzijaNova(3)))
 
             If iVerzNova > iVerzihaStara Then
                 If autoProvijera Then
@@ -148,6 +153,7 @@ Public Class Form1
                 Dim dtCustomPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
                 Dim intPos As Integer = dtCustomPath.IndexOf(New String(":".ToCharArray))
                 strPath = dtCustomPath.Substring(intPos + 2)
+                strVerzijaStara = "0.0.0.0"
             End If
         End If
     End Sub
@@ -159,7 +165,7 @@ Public Class Form1
                 Case "1"
                     Application.DoEvents()
                     autoProvijera = True
-                    btnInstaliraj.PerformClick()
+                    btnProvijeri.PerformClick()
                     btnInstaliraj.Enabled = False
                 Case Else
                     btnInstaliraj.Enabled = True
