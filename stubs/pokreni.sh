@@ -22,4 +22,4 @@ trap "kill $!" EXIT
 sleep 1
 echo "Installation in $T/program, registry in $T/registry"
 MONO_REGISTRY_PATH="$T/registry" MONO_IOMAP=all http_proxy="http://127.0.0.1:$PORT" \
-    mono 003_Updater/src/bin/Debug/net48/Updater.exe "$@"
+    mono Updater/bin/Debug/net48/Updater.exe "$@"
