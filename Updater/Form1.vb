@@ -48,32 +48,32 @@ Public Class Form1
         progres.Value = e.ProgressPercentage
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProvijeri.Click
+    Private Sub btnProvijeri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProvijeri.Click
         Try
             lbOpis.Text = "Kontaktiram poslužitelj ..."
             progres.Value = 0
             progres.Maximum = 2
 
             Dim stream = klijent.OpenRead("http://www.app-updates.example/Instalacije/PutniNalog/Verzija.txt")
-            Dim autoline As New System.IO.StreamReader(stream)
-            Dim strLine As String = autoline.ReadLine
-            autoline.Close()
+            Dim reader As New System.IO.StreamReader(stream)
+            Dim strLine As String = reader.ReadLine
+            reader.Close()
             stream.Close()
 
             Application.DoEvents()
 
-            Dim strVerzijaNova() As String
+            Dim strVerzija() As String
             lbOpis.Text = "Provjeravam verziju ..."
             progres.Value += 1
 
-            strVerzijaNova = strLine.Split(".".ToCharArray)
+            strVerzija = strLine.Split(".".ToCharArray)
 
-            Dim iVerzNova As New Version(CInt(strVerzijaNova(0)), CInt(strVerzijaNova(1)), CInt(strVerzijaNova(2)), CInt(strVerzijaNova(3)))
+            Dim verzijaNova As New Version(strVerzija(0), strVerzija(1), strVerzija(2), strVerzija(3))
 
-            strVerzijaNova = strVerzijaStara.Split(".".ToCharArray)
-            Dim iVerzihaStara As New Version(CInt(strVerzijaNova(0)), CInt(strVerzijaNova(1)), CInt(strVerzijaNova(2)), CInt(strVerzijaNova(3)))
+            strVerzija = strVerzijaStara.Split(".".ToCharArray)
+            Dim verzijaStara As New Version(strVerzija(0), strVerzija(1), strVerzija(2), strVerzija(3))
 
-            If iVerzNova > iVerzihaStara Then
+            If verzijaNova > verzijaStara Then
                 If autoProvijera Then
                     btnInstaliraj.Enabled = True   'trigerat će instalacija
                     btnInstaliraj.PerformClick()
@@ -124,8 +124,6 @@ Public Class Form1
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            Dim myProcess As New Process
-            myProcess.StartInfo.UseShellExecute = True
             Process.Start("http://www.product-info.example/Verzije.html")
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -150,9 +148,9 @@ Public Class Form1
                 strVerzijaStara = objValue.ToString
 
             Else
-                Dim dtCustomPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
-                Dim intPos As Integer = dtCustomPath.IndexOf(New String(":".ToCharArray))
-                strPath = dtCustomPath.Substring(intPos + 2)
+                Dim strCustomPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+                Dim intPos As Integer = strCustomPath.IndexOf(":")
+                strPath = strCustomPath.Substring(intPos + 2)
                 strVerzijaStara = "0.0.0.0"
             End If
         End If
