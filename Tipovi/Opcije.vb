@@ -829,15 +829,15 @@ Public Class Opcije
 #End Region
 
 #Region "Public Methods"
-    Public Function FormatXml(ByVal nesto As String) As String
+    Public Function FormatXml(ByVal tekst As String) As String
 
         ' Nothing is written as an empty attribute, so it reads back as an empty string, not
         ' Nothing.
-        If Not nesto Is Nothing Then
+        If Not tekst Is Nothing Then
             ' "&" must be replaced first, otherwise the "&" inside the later "&lt;" etc. would be
             ' escaped again; "A&B<" becomes "A&amp;B&lt;". Apostrophes are left alone because
             ' every attribute is written inside double quotes.
-            Return nesto.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;")
+            Return tekst.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;")
         End If
 
         Return String.Empty
@@ -908,10 +908,9 @@ Public Class Opcije
         ' child of root as that element.
         xmlSettings.AppendLine("</root>")
 
-        Dim xmlkonf = xmlSettings.ToString()
         ' Parsing the built string first means malformed text throws an XmlException before Save,
         ' so config.xml is not overwritten with content that cannot be read back.
-        XMLDOK.LoadXml(xmlkonf)
+        XMLDOK.LoadXml(xmlSettings.ToString())
         ' Exceptions from Save are not caught here, so a write failure reaches whoever called the
         ' property setter.
         XMLDOK.Save(mAppPath & "\config.xml")
@@ -937,8 +936,7 @@ Public Class Opcije
                 ' unknown attributes are ignored, so adding a new option needs both a new
                 ' attribute in SpremiSettings and a Case here.
                 For Each xAttr As XmlNode In nNod.Attributes
-                    Dim xomg As String = xAttr.Name
-                    Select Case xomg
+                    Select Case xAttr.Name
                         Case "AutoIspisPregledaoBlagajnikTekst"
                             Try
                                 _AutoIspisPregledaoBlagajnikTekst = xAttr.InnerText
@@ -1257,9 +1255,9 @@ Public Class Opcije
                                 ' Sizes are stored as "Width;Height", e.g. "4;635". Unlike the
                                 ' colours, a wrong part count has no Else, so the field keeps its
                                 ' current value.
-                                Dim svatko As String() = xAttr.InnerText.Split(";".ToCharArray)
-                                If svatko.Length = 2 Then
-                                    _PanNalLijevo = New Size(svatko(0), svatko(1))
+                                Dim aAttr As String() = xAttr.InnerText.Split(";".ToCharArray)
+                                If aAttr.Length = 2 Then
+                                    _PanNalLijevo = New Size(aAttr(0), aAttr(1))
                                 End If
 
                             Catch ex As Exception
@@ -1268,9 +1266,9 @@ Public Class Opcije
 
                         Case "PanNalGore"
                             Try
-                                Dim svatko As String() = xAttr.InnerText.Split(";".ToCharArray)
-                                If svatko.Length = 2 Then
-                                    _PanNalGore = New Size(svatko(0), svatko(1))
+                                Dim aAttr As String() = xAttr.InnerText.Split(";".ToCharArray)
+                                If aAttr.Length = 2 Then
+                                    _PanNalGore = New Size(aAttr(0), aAttr(1))
                                 End If
 
                             Catch ex As Exception
@@ -1279,9 +1277,9 @@ Public Class Opcije
 
                         Case "PanNalDesno"
                             Try
-                                Dim svatko As String() = xAttr.InnerText.Split(";".ToCharArray)
-                                If svatko.Length = 2 Then
-                                    _PanNalDesno = New Size(svatko(0), svatko(1))
+                                Dim aAttr As String() = xAttr.InnerText.Split(";".ToCharArray)
+                                If aAttr.Length = 2 Then
+                                    _PanNalDesno = New Size(aAttr(0), aAttr(1))
                                 End If
 
                             Catch ex As Exception
@@ -1292,9 +1290,9 @@ Public Class Opcije
 
                         Case "PanLokoLijevo"
                             Try
-                                Dim svatko As String() = xAttr.InnerText.Split(";".ToCharArray)
-                                If svatko.Length = 2 Then
-                                    _PanLokoLijevo = New Size(svatko(0), svatko(1))
+                                Dim aAttr As String() = xAttr.InnerText.Split(";".ToCharArray)
+                                If aAttr.Length = 2 Then
+                                    _PanLokoLijevo = New Size(aAttr(0), aAttr(1))
                                 End If
 
                             Catch ex As Exception
@@ -1303,9 +1301,9 @@ Public Class Opcije
 
                         Case "PanLokoGore"
                             Try
-                                Dim svatko As String() = xAttr.InnerText.Split(";".ToCharArray)
-                                If svatko.Length = 2 Then
-                                    _PanLokoGore = New Size(svatko(0), svatko(1))
+                                Dim aAttr As String() = xAttr.InnerText.Split(";".ToCharArray)
+                                If aAttr.Length = 2 Then
+                                    _PanLokoGore = New Size(aAttr(0), aAttr(1))
                                 End If
 
                             Catch ex As Exception
@@ -1316,9 +1314,9 @@ Public Class Opcije
 
                         Case "PanLokoDesno"
                             Try
-                                Dim svatko As String() = xAttr.InnerText.Split(";".ToCharArray)
-                                If svatko.Length = 2 Then
-                                    _PanLokoDesno = New Size(svatko(0), svatko(1))
+                                Dim aAttr As String() = xAttr.InnerText.Split(";".ToCharArray)
+                                If aAttr.Length = 2 Then
+                                    _PanLokoDesno = New Size(aAttr(0), aAttr(1))
                                 End If
 
                             Catch ex As Exception
